@@ -2,7 +2,7 @@ Public Class Main
 
 #Region "Global Variables"
 
-    Shared slicerversion = "0.0.1.1"           'Version Number
+    Friend Shared slicerversion = "0.0.1.1"           'Version Number
     Private Shared onePixel As Double       '# of degrees in 1 pixel
     ''' <summary>
     ''' Set by TrackBar1 (1 to 36) or typed in by double-click.
