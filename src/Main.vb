@@ -52,6 +52,7 @@ Public Class Main
         ' A missing file returns quietly and leaves the status text unchanged.
         If Dir(pathfile) = "" Then Exit Sub
         StatusBar.Text = "Working..."
+        slicer_set = False
         filehandle = FreeFile()
         FileOpen(filehandle, pathfile, OpenMode.Input)
         filehandleout = FreeFile()

@@ -61,6 +61,17 @@ Public Class MainTests
     End Sub
 
     <Fact>
+    Public Sub Open_AFileWithoutPanoramaLineAfterAGoodOne_IsReportedAndItsSummaryDeleted()
+        Open(Pts(folder))
+        Dim bad = Path.Combine(folder, "bad.pts")
+        System.IO.File.WriteAllLines(bad, {"# no panorama here", "o f0 y0 r0 p0 v50"})
+        Open(bad)
+        Assert.Contains("|Slicer was unable to find panorama declarations!", ui.Seen)
+        Assert.False(System.IO.File.Exists(Path.Combine(folder, "bad.slicer")))
+        Assert.True(System.IO.File.Exists(Path.Combine(folder, "pano.slicer")))
+    End Sub
+
+    <Fact>
     Public Sub Slices_AreSetByTheTrackbarOrATypedNumber_AndANonNumericAnswerOrCancelChangesNothing()
         Open(Pts(folder))
         Forms.Scroll(main.TrackBar1, 4)
