@@ -56,9 +56,8 @@ Public Class Main
         filehandle = FreeFile()
         FileOpen(filehandle, pathfile, OpenMode.Input)
         filehandleout = FreeFile()
-        ' Takes everything before the first dot anywhere in the path, so a dot in a folder name
-        ' shortens the output name.
-        Fileout = Split(pathfile, ".", Compare:=vbTextCompare)(0) & ".slicer"
+        ' The summary takes the input's name up to its last dot.
+        Fileout = Strings.Left(pathfile, InStrRev(pathfile, ".") - 1) & ".slicer"
         FileOpen(filehandleout, Fileout, OpenMode.Output)
 
         'check the file
@@ -173,13 +172,13 @@ err:
             FileOpen(filehandle, pathfile, OpenMode.Input)
 
             filehandleout = FreeFile()
-            ' The extension is the second dot-separated part of the path, and it also picks the
-            ' pts header and the batch file.
-            Fileout = Split(pathfile, ".", Compare:=vbTextCompare)(0) + "_slice" + cv + LTrim(Str(sl_var)) + "." + Split(pathfile, ".", Compare:=vbTextCompare)(1)
+            ' The extension follows the path's last dot, and it also picks the pts header and the
+            ' batch file.
+            Fileout = Strings.Left(pathfile, InStrRev(pathfile, ".") - 1) + "_slice" + cv + LTrim(Str(sl_var)) + "." + Mid(pathfile, InStrRev(pathfile, ".") + 1)
             FileOpen(filehandleout, Fileout, OpenMode.Output)
 
             'write lines of program in here
-            If Split(pathfile, ".", Compare:=vbTextCompare)(1) = "pts" Then
+            If Mid(pathfile, InStrRev(pathfile, ".") + 1) = "pts" Then
                 PrintLine(filehandleout, "# ptGui project file")
             End If
             PrintLine(filehandleout, "# Modified by Slicer Ver." + slicerversion)
@@ -190,7 +189,7 @@ err:
 
                 If Strings.Left(Filein, 12) = "#-outputfile" Then
                     'Rename output files
-                    Filein = "#-outputfile " + Split(pano_name, ".", Compare:=vbTextCompare)(0) + "_slice" + cv + LTrim(Str(sl_var)) + "." + Split(pano_name, ".", Compare:=vbTextCompare)(1)
+                    Filein = "#-outputfile " + Strings.Left(pano_name, InStrRev(pano_name, ".") - 1) + "_slice" + cv + LTrim(Str(sl_var)) + "." + Mid(pano_name, InStrRev(pano_name, ".") + 1)
                     PrintLine(filehandleout, Filein)
                 Else
 
@@ -260,15 +259,15 @@ err:
 
 
         'Create a bat file
-        If Split(pathfile, ".", Compare:=vbTextCompare)(1) = "pto" Then 'make sure a batch file is required
+        If Mid(pathfile, InStrRev(pathfile, ".") + 1) = "pto" Then 'make sure a batch file is required
             filehandleout = FreeFile()
-            Fileout = Split(pathfile, ".", Compare:=vbTextCompare)(0) + "_slices.bat"
+            Fileout = Strings.Left(pathfile, InStrRev(pathfile, ".") - 1) + "_slices.bat"
             FileOpen(filehandleout, Fileout, OpenMode.Output)
             For i = 1 To no
                 cv = Strings.Left(digit, Len(LTrim(digit)) - Len(LTrim(Str(i))))
                 ' Each nona call writes to the slice base name and reads that slice's project
                 ' file.
-                PrintLine(filehandleout, "nona -t 2 -o """ + Split(pathfile, ".", Compare:=vbTextCompare)(0) + "_slice" + cv + LTrim(Str(i)) + """ """ + Split(pathfile, ".", Compare:=vbTextCompare)(0) + "_slice" + cv + LTrim(Str(i)) + "." + Split(pathfile, ".", Compare:=vbTextCompare)(1) + """")
+                PrintLine(filehandleout, "nona -t 2 -o """ + Strings.Left(pathfile, InStrRev(pathfile, ".") - 1) + "_slice" + cv + LTrim(Str(i)) + """ """ + Strings.Left(pathfile, InStrRev(pathfile, ".") - 1) + "_slice" + cv + LTrim(Str(i)) + "." + Mid(pathfile, InStrRev(pathfile, ".") + 1) + """")
             Next
             FileClose(filehandleout)
         End If

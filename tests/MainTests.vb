@@ -135,6 +135,27 @@ Public Class MainTests
     End Sub
 
     <Fact>
+    Public Sub DottedFolder_APtsAndAPtoAreReadAndSlicedBesideThemselves()
+        Dim dotted = Path.Combine(folder, "shoot.v2")
+        Dim ptsFile = Pts(dotted)
+        Dim ptoFile = Path.Combine(dotted, "pano.pto")
+        System.IO.File.WriteAllLines(ptoFile, {"p f2 w8000 h4000 v360 n""TIFF_m c:LZW""", "i w4000 h3000 f0 v50 r0 p0 y0 n""a.jpg"""})
+        For Each file In {ptsFile, ptoFile}
+            Open(file)
+            Forms.Scroll(main.TrackBar1, 2)
+            Generate()
+        Next
+
+        Assert.Empty(Directory.GetFiles(folder))
+        Assert.Equal({"pano.pto", "pano.pts", "pano.slicer", "pano_slice1.pto", "pano_slice1.pts", "pano_slice2.pto", "pano_slice2.pts", "pano_slices.bat"},
+                     Directory.GetFiles(dotted).Select(AddressOf Path.GetFileName).OrderBy(Function(n) n, StringComparer.Ordinal))
+        Assert.Equal("#-outputfile " + Path.Combine(dotted, "pano_slice2.tif"), System.IO.File.ReadAllLines(Path.Combine(dotted, "pano_slice2.pts")).Last())
+        Dim base = Path.Combine(dotted, "pano_slice")
+        Assert.Equal({"nona -t 2 -o """ + base + "1"" """ + base + "1.pto""", "nona -t 2 -o """ + base + "2"" """ + base + "2.pto"""},
+                     System.IO.File.ReadAllLines(Path.Combine(dotted, "pano_slices.bat")))
+    End Sub
+
+    <Fact>
     Public Sub About_OpensTheAboutBoxWithNameAndVersion_AgainAfterItWasClosed()
         For Each time In {1, 2}
             main.MenuAbout.PerformClick()
