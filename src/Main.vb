@@ -299,8 +299,7 @@ err:
             ReadPT(FileName.Text)
             If slicer_set = True Then
                 SliderPanel.Enabled = True
-                ' Overscan is read from the trackbar here, not from the shared overscan field.
-                display_slice_values(TrackBar1.Value, Track_Overscan.Value * 100)
+                display_slice_values(noofslices, overscan)
             End If
 
 
@@ -326,7 +325,7 @@ err:
     Private Sub trackBar1_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar1.Scroll
         noofslices = TrackBar1.Value
 
-        display_slice_values(noofslices, Track_Overscan.Value * 100)
+        display_slice_values(noofslices, overscan)
 
     End Sub
 
@@ -357,7 +356,7 @@ err:
     End Sub
 
     Private Sub over_val_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles over_val.DoubleClick, Label8.DoubleClick
-        Dim answer As String = InputBox("How much overscan do you want to use", "Overscan", LTrim(Str(Track_Overscan.Value * 100)))
+        Dim answer As String = InputBox("How much overscan do you want to use", "Overscan", LTrim(Str(overscan)))
         If Not IsNumeric(answer) Then Exit Sub
         overscan = answer
         display_slice_values(noofslices, overscan)

@@ -156,6 +156,27 @@ Public Class MainTests
     End Sub
 
     <Fact>
+    Public Sub TypedValues_AreShownAfterATrackbarMovesOrAFileIsOpened_AndGenerateUsesThem()
+        Dim file = Pts(folder)
+        Open(file)
+        ui.Answers.Enqueue("300")
+        Forms.DoubleClick(main.over_val)
+        Forms.Scroll(main.TrackBar1, 2)
+        Assert.Equal("~25 MPix", main.pps.Text)
+        ui.Answers.Enqueue(Nothing)
+        Forms.DoubleClick(main.Label8)
+        Assert.Equal("Overscan|300", ui.Seen.Last())
+
+        ui.Answers.Enqueue("4")
+        Forms.DoubleClick(main.SliceNoDisplay)
+        Open(file)
+        Assert.Equal({"4", "2500 px", "~13 MPix", " 300 px"}, {main.SliceNoDisplay.Text, main.ppsx.Text, main.pps.Text, main.over_val.Text})
+        Generate()
+        Assert.Equal("Finished!| 4 Slice(s) generated", ui.Seen.Last())
+        Assert.StartsWith("p w2800 ", System.IO.File.ReadAllLines(Path.Combine(folder, "pano_slice4.pts"))(2))
+    End Sub
+
+    <Fact>
     Public Sub About_OpensTheAboutBoxWithNameAndVersion_AgainAfterItWasClosed()
         For Each time In {1, 2}
             main.MenuAbout.PerformClick()
