@@ -44,7 +44,9 @@ Friend Class Forms
         Next
     End Sub
 
-    Public Shared Sub DoubleClick(ByVal control As Control)
+    ''' <summary>Double-clicks the control and types the answer into what that opens.</summary>
+    Public Sub DoubleClick(ByVal control As Control, ByVal typed As String)
+        Answers.Enqueue(typed)
         GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
     End Sub
 

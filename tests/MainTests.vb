@@ -25,11 +25,11 @@ Public Class MainTests
         Return file
     End Function
 
-    Private Sub Open(ByVal file As String, Optional ByVal item As Object = Nothing)
+    Private Sub Open(ByVal file As String, Optional ByVal fromMenu As Boolean = False)
         ' Mono's dialog starts in the last folder it showed, and refuses any name while that is gone.
         main.OpenFileDialog.InitialDirectory = Path.GetDirectoryName(file)
         ui.Answers.Enqueue(file)
-        If item Is main.MenuFileOpen Then main.MenuFileOpen.PerformClick() Else main.ChooseFile.PerformClick()
+        If fromMenu Then main.MenuFileOpen.PerformClick() Else main.ChooseFile.PerformClick()
     End Sub
 
     Private Sub Generate()
@@ -55,7 +55,7 @@ Public Class MainTests
 
         Forms.Scroll(main.TrackBar1, 4)
         Forms.Scroll(main.Track_Overscan, 0)
-        Open(file, main.MenuFileOpen)
+        Open(file, fromMenu:=True)
         Assert.Equal(file, main.FileName.Text)
         Assert.Equal({"2500 px", "~11 MPix"}, {main.ppsx.Text, main.pps.Text})
     End Sub
@@ -77,13 +77,10 @@ Public Class MainTests
         Forms.Scroll(main.TrackBar1, 4)
         Assert.Equal({"4", "2500 px"}, {main.SliceNoDisplay.Text, main.ppsx.Text})
 
-        ui.Answers.Enqueue("5")
-        Forms.DoubleClick(main.SliceNoDisplay)
+        ui.DoubleClick(main.SliceNoDisplay, "5")
         Assert.Equal("Slices|4", ui.Seen.Last())
-        ui.Answers.Enqueue("five")
-        Forms.DoubleClick(main.Label1)
-        ui.Answers.Enqueue(Nothing)
-        Forms.DoubleClick(main.SliceNoDisplay)
+        ui.DoubleClick(main.Label1, "five")
+        ui.DoubleClick(main.SliceNoDisplay, Nothing)
         Assert.Equal("Slices|5", ui.Seen.Last())
         Assert.Equal({"5", "2000 px"}, {main.SliceNoDisplay.Text, main.ppsx.Text})
     End Sub
@@ -95,10 +92,8 @@ Public Class MainTests
         Forms.Scroll(main.Track_Overscan, 3)
         Assert.Equal({" 300 px", "~49 MPix"}, {main.over_val.Text, main.pps.Text})
 
-        ui.Answers.Enqueue("2000")
-        Forms.DoubleClick(main.over_val)
-        ui.Answers.Enqueue("lots")
-        Forms.DoubleClick(main.Label8)
+        ui.DoubleClick(main.over_val, "2000")
+        ui.DoubleClick(main.Label8, "lots")
         Assert.Equal({" 2000 px", "~57 MPix"}, {main.over_val.Text, main.pps.Text})
     End Sub
 
@@ -106,8 +101,7 @@ Public Class MainTests
     Public Sub Generate_WritesOneProjectPerSliceWithItsWidthFieldOfViewYawAndOutputFile()
         Open(Pts(folder))
         Forms.Scroll(main.TrackBar1, 12)
-        ui.Answers.Enqueue("200")
-        Forms.DoubleClick(main.over_val)
+        ui.DoubleClick(main.over_val, "200")
         Generate()
 
         Assert.Equal("Finished!| 12 Slice(s) generated", ui.Seen.Last())
@@ -159,16 +153,13 @@ Public Class MainTests
     Public Sub TypedValues_AreShownAfterATrackbarMovesOrAFileIsOpened_AndGenerateUsesThem()
         Dim file = Pts(folder)
         Open(file)
-        ui.Answers.Enqueue("300")
-        Forms.DoubleClick(main.over_val)
+        ui.DoubleClick(main.over_val, "300")
         Forms.Scroll(main.TrackBar1, 2)
         Assert.Equal("~25 MPix", main.pps.Text)
-        ui.Answers.Enqueue(Nothing)
-        Forms.DoubleClick(main.Label8)
+        ui.DoubleClick(main.Label8, Nothing)
         Assert.Equal("Overscan|300", ui.Seen.Last())
 
-        ui.Answers.Enqueue("4")
-        Forms.DoubleClick(main.SliceNoDisplay)
+        ui.DoubleClick(main.SliceNoDisplay, "4")
         Open(file)
         Assert.Equal({"4", "2500 px", "~13 MPix", " 300 px"}, {main.SliceNoDisplay.Text, main.ppsx.Text, main.pps.Text, main.over_val.Text})
         Generate()
