@@ -342,8 +342,8 @@ err:
     Private Sub SliceNoDisplay_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SliceNoDisplay.DoubleClick, Label1.DoubleClick
 
         Dim answer As String = InputBox("How many slices do you want to use", "Slices", LTrim(Str(noofslices)))
-        If Not IsNumeric(answer) Then Exit Sub
-        ' A typed value is only checked to be numeric, not to fall in the trackbar range.
+        If Not IsNumeric(answer) OrElse CDbl(answer) < 1 Then Exit Sub
+        ' A typed value must be at least 1, but it may go beyond the trackbar range.
         noofslices = answer
         display_slice_values(noofslices, overscan)
 
