@@ -11,7 +11,7 @@ Public Class Main
     ''' <summary>
     ''' Overlap in pixels. The trackbar sets it in steps of 100 from 0 to 5000.
     ''' </summary>
-    Shared overscan = 100 * 0                  '# pixels overlap
+    Shared overscan = 0                        '# pixels overlap
     Shared slicer_set = False
 #End Region
 
