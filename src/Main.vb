@@ -289,12 +289,10 @@ err:
 
     Private Sub ChooseFile_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChooseFile.Click, MenuFileOpen.Click
 
-        Dim pathfile As String
         Dim dlgOpen As DialogResult
         dlgOpen = OpenFileDialog.ShowDialog(Me)
 
         If dlgOpen = Windows.Forms.DialogResult.OK Then
-            pathfile = OpenFileDialog.FileName
             FileName.Text = OpenFileDialog.FileName
             ReadPT(FileName.Text)
             If slicer_set = True Then
