@@ -75,20 +75,20 @@ Public Class Main
                 Dim i As Integer = 1
                 Dim SliceString As String = "slicer" + LTrim(slicerversion) + " "
                 Dim j As Integer = UBound(pt_line)
-                Dim pts_variables As String
+                Dim pts_letter As String
 
                 'go to the end of line and find "w" and "h" with values
 
                 While i <= j
-                    pts_variables = Strings.Left(pt_line(i), 1) 'Get the first Char
+                    pts_letter = Strings.Left(pt_line(i), 1) 'Get the first Char
 
-                    If pts_variables = "w" Then
+                    If pts_letter = "w" Then
                         pano_width = Val(Strings.Right(pt_line(i), Len(pt_line(i)) - 1))
-                    ElseIf pts_variables = "v" Then
+                    ElseIf pts_letter = "v" Then
                         pano_hfov = Val(Strings.Right(pt_line(i), Len(pt_line(i)) - 1))
-                    ElseIf pts_variables = "h" Then
+                    ElseIf pts_letter = "h" Then
                         pano_height = Val(Strings.Right(pt_line(i), Len(pt_line(i)) - 1))
-                    ElseIf pts_variables = "f" Then
+                    ElseIf pts_letter = "f" Then
                         projection_type = Val(Strings.Right(pt_line(i), Len(pt_line(i)) - 1))
                         ' Only f1 and f2 pass without a warning; reading still continues.
                         If projection_type <> 1 And projection_type <> 2 Then
@@ -142,7 +142,7 @@ err:
         Dim Fileout, Filein, pts_line, cv As String
         Dim filehandle, filehandleout, i, sl_var, pixel_slice As Integer
         Dim hfov_slice As Double
-        Dim SliceString As String
+        Dim pts_letter As String
         On Error GoTo err
         Dim no As Integer = noofslices
         ' Input is locked during slicing and unlocked again on both the normal exit and the error
@@ -205,10 +205,10 @@ err:
 
                             'go to the end of line and find "h" and "w" with values
                             For i = 1 To UBound(pts_variables)
-                                SliceString = Strings.Left(pts_variables(i), 1) 'Get the first Char
-                                If SliceString = "w" Then
+                                pts_letter = Strings.Left(pts_variables(i), 1) 'Get the first Char
+                                If pts_letter = "w" Then
                                     pts_heading = pts_heading + "w" + LTrim(Str(pixel_slice + overscan)) + " "
-                                ElseIf SliceString = "v" Then
+                                ElseIf pts_letter = "v" Then
                                     ' Overscan is turned into degrees with the same degrees per
                                     ' pixel, so the slice keeps the source scale. For 10000 px,
                                     ' 360 degrees (0.036 per px), 4 slices and 200 px overscan
@@ -227,9 +227,9 @@ err:
                             pts_variables = Split(Filein, " ", Compare:=vbTextCompare)
                             Dim pts_heading As String = pts_line
                             For i = 1 To UBound(pts_variables)
-                                SliceString = Strings.Left(pts_variables(i), 1) 'Get the first Char
+                                pts_letter = Strings.Left(pts_variables(i), 1) 'Get the first Char
 
-                                If SliceString = "y" Then
+                                If pts_letter = "y" Then
                                     ' Shifts each image's yaw so the centre of this slice faces
                                     ' forward. For 360 degrees and 4 slices (90 each), slice 1
                                     ' adds 180 - (90 - 45) = 135 and slice 4 adds 180 - (360 - 45)
