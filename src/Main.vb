@@ -139,7 +139,7 @@ err:
 
     Sub Slice(ByVal pathfile As String)
 
-        Dim Fileout, Filein, pts_line, cv As String
+        Dim Fileout, Filein, pts_line, leading_zeros As String
         Dim filehandle, filehandleout, i, sl_var, pixel_slice As Integer
         Dim hfov_slice As Double
         Dim pts_letter As String
@@ -165,7 +165,7 @@ err:
         For sl_var = 1 To no
             ' Fills the number up to that width, e.g. with 12 slices slice 3 gets "0" and becomes
             ' "_slice03", so the names sort in order.
-            cv = Strings.Left(digit, Len(LTrim(digit)) - Len(LTrim(Str(sl_var))))
+            leading_zeros = Strings.Left(digit, Len(LTrim(digit)) - Len(LTrim(Str(sl_var))))
             'V is common for PTO and PTS files
             filehandle = FreeFile()
             ' The source file is opened and read again from the top for each slice.
@@ -174,7 +174,7 @@ err:
             filehandleout = FreeFile()
             ' The extension follows the path's last dot, and it also picks the pts header and the
             ' batch file.
-            Fileout = Strings.Left(pathfile, InStrRev(pathfile, ".") - 1) + "_slice" + cv + LTrim(Str(sl_var)) + "." + Mid(pathfile, InStrRev(pathfile, ".") + 1)
+            Fileout = Strings.Left(pathfile, InStrRev(pathfile, ".") - 1) + "_slice" + leading_zeros + LTrim(Str(sl_var)) + "." + Mid(pathfile, InStrRev(pathfile, ".") + 1)
             FileOpen(filehandleout, Fileout, OpenMode.Output)
 
             'write lines of program in here
@@ -189,7 +189,7 @@ err:
 
                 If Strings.Left(Filein, 12) = "#-outputfile" Then
                     'Rename output files
-                    Filein = "#-outputfile " + Strings.Left(pano_name, InStrRev(pano_name, ".") - 1) + "_slice" + cv + LTrim(Str(sl_var)) + "." + Mid(pano_name, InStrRev(pano_name, ".") + 1)
+                    Filein = "#-outputfile " + Strings.Left(pano_name, InStrRev(pano_name, ".") - 1) + "_slice" + leading_zeros + LTrim(Str(sl_var)) + "." + Mid(pano_name, InStrRev(pano_name, ".") + 1)
                     PrintLine(filehandleout, Filein)
                 Else
 
@@ -264,10 +264,10 @@ err:
             Fileout = Strings.Left(pathfile, InStrRev(pathfile, ".") - 1) + "_slices.bat"
             FileOpen(filehandleout, Fileout, OpenMode.Output)
             For i = 1 To no
-                cv = Strings.Left(digit, Len(LTrim(digit)) - Len(LTrim(Str(i))))
+                leading_zeros = Strings.Left(digit, Len(LTrim(digit)) - Len(LTrim(Str(i))))
                 ' Each nona call writes to the slice base name and reads that slice's project
                 ' file.
-                PrintLine(filehandleout, "nona -t 2 -o """ + Strings.Left(pathfile, InStrRev(pathfile, ".") - 1) + "_slice" + cv + LTrim(Str(i)) + """ """ + Strings.Left(pathfile, InStrRev(pathfile, ".") - 1) + "_slice" + cv + LTrim(Str(i)) + "." + Mid(pathfile, InStrRev(pathfile, ".") + 1) + """")
+                PrintLine(filehandleout, "nona -t 2 -o """ + Strings.Left(pathfile, InStrRev(pathfile, ".") - 1) + "_slice" + leading_zeros + LTrim(Str(i)) + """ """ + Strings.Left(pathfile, InStrRev(pathfile, ".") - 1) + "_slice" + leading_zeros + LTrim(Str(i)) + "." + Mid(pathfile, InStrRev(pathfile, ".") + 1) + """")
             Next
             FileClose(filehandleout)
         End If
